@@ -183,10 +183,10 @@ Partial Public Class ICUpdtINT
                         lqty = Val(DataGridView1.Rows(j).Cells("QTY").Value)
                     End If
 
-                    ' The rate comes from calcDiv of the amount rounded to 2 places and the
+                    ' The rate comes from Calc_Divide of the amount rounded to 2 places and the
                     ' quantity rounded to 3 places. Math.Round without a mode rounds halves to
                     ' even, so 2.5 becomes 2.
-                    lcostrate = calcDiv(Math.Round(lamount, 2), Math.Round(lqty, 3))
+                    lcostrate = Calc_Divide(Math.Round(lamount, 2), Math.Round(lqty, 3))
                     lcostrate = Math.Round(lcostrate, 4)
 
                     mtranno = 0

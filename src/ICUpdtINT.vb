@@ -48,4 +48,33 @@ Partial Public Class ICUpdtINT
             MyBase.Dispose(disposing)
         End Try
     End Sub
+    ''' <summary>
+    ''' sBranDesc: the name of the session's branch.
+    ''' </summary>
+    Private Sub InitBranch()
+        sBranDesc = getitem(dsnCompType, dsnCompStr, "select brandesc from adbranches where brancode=@p0", Val(DLLModule.sBranCode))
+    End Sub
+
+    ''' <summary>
+    ''' sPostDate: the last posted day, as yyyyMMdd.
+    ''' </summary>
+    Private Sub InitPosting()
+        DLLModule.sPostDate = getitem(dsnCompType, dsnCompStr, "select max(postdate) from adposting")
+    End Sub
+
+    ''' <summary>
+    ''' The voucher's lines: its live outgoing (C) lines in tranno order. The item code column
+    ''' holds text, so that "?" can be typed into it to open the item list.
+    ''' </summary>
+    Private Sub PopDataGridView1()
+        Dim dtLines As DataTable = getdata(dsnCompType, dsnCompStr, "select a.tranno,a.itemcode,a.itemdesc,b.packsize,b.pkngunit,b.measunit,a.qtyc,a.qtyp,a.qty from ictran" & DLLModule.sYearTag & " a " &
+            "left join icitems" & DLLModule.sYearTag & " b on b.itemcode=a.itemcode " &
+            "where (a.iscancel is null or a.iscancel<=0) and a.drcrtype='C' and a.brancode=@p0 and a.vochtype=@p1 and a.vochno=@p2 order by a.tranno", Val(brancode.Text), vochtype.Text, vochno.Text)
+        Dim dtGrid As DataTable = dtLines.Clone()
+        dtGrid.Columns("itemcode").DataType = GetType(String)
+        For Each mRow As DataRow In dtLines.Rows
+            dtGrid.ImportRow(mRow)
+        Next
+        DataGridView1.DataSource = dtGrid
+    End Sub
 End Class
