@@ -109,7 +109,7 @@ Public Class FindVoucher
         With DataGridView1
             If .SelectedRows.Count > 0 Then
                 If .SelectedRows(0).Index <> .Rows.Count - 1 Then
-                    TextBox2.Text = .Rows(0).Cells(1).Value
+                    TextBox2.Text = .SelectedRows(0).Cells(1).Value
                 End If
             End If
         End With

@@ -72,9 +72,92 @@ Partial Public Class ICUpdtINT
             "where (a.iscancel is null or a.iscancel<=0) and a.drcrtype='C' and a.brancode=@p0 and a.vochtype=@p1 and a.vochno=@p2 order by a.tranno", Val(brancode.Text), vochtype.Text, vochno.Text)
         Dim dtGrid As DataTable = dtLines.Clone()
         dtGrid.Columns("itemcode").DataType = GetType(String)
+        ' A new or cleared cell holds "" or 0, never null, as the grid's handlers expect.
+        For Each mCol As DataColumn In dtGrid.Columns
+            mCol.DefaultValue = If(mCol.DataType Is GetType(String), "", CObj(0))
+        Next
         For Each mRow As DataRow In dtLines.Rows
             dtGrid.ImportRow(mRow)
         Next
         DataGridView1.DataSource = dtGrid
+        For Each mGridCol As DataGridViewColumn In DataGridView1.Columns
+            mGridCol.DefaultCellStyle.DataSourceNullValue = dtGrid.Columns(mGridCol.DataPropertyName).DefaultValue
+        Next
+    End Sub
+
+    Private Sub BAdd1_Click(sender As Object, e As EventArgs) Handles BAdd1.Click
+        If AddMode < 1 Then Exit Sub
+        Call RefrTotal()
+        Dim dtGrid As DataTable = DataGridView1.DataSource
+        Dim mRow As DataRow = dtGrid.NewRow
+        mRow("tranno") = mtranno + 1
+        dtGrid.Rows.Add(mRow)
+        DataGridView1.CurrentCell = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells("itemcode")
+        DataGridView1.Focus()
+    End Sub
+
+    Private Sub BDel1_Click(sender As Object, e As EventArgs) Handles BDel1.Click
+        If AddMode < 1 Or DataGridView1.CurrentRow Is Nothing Then Exit Sub
+        DataGridView1.Rows.Remove(DataGridView1.CurrentRow)
+        Call RefrTotal()
+    End Sub
+
+    Private Sub DataGridView1_Click(sender As Object, e As EventArgs) Handles DataGridView1.Click
+        If AddMode < 1 Or DataGridView1.CurrentRow Is Nothing Then Exit Sub
+        If IsDBNull(DataGridView1.CurrentRow.Cells("itemcode").Value) Then
+            itemcode.Text = 0
+        Else
+            itemcode.Text = Val(DataGridView1.CurrentRow.Cells("itemcode").Value)
+        End If
+        If IsDBNull(DataGridView1.CurrentRow.Cells("itemdesc").Value) Then
+            itemdesc.Text = ""
+        Else
+            itemdesc.Text = Trim(DataGridView1.CurrentRow.Cells("itemdesc").Value)
+        End If
+        ShowStock()
+    End Sub
+
+    Private Sub cmdFind_Click(sender As Object, e As EventArgs) Handles cmdFind.Click
+        ' Refused while a record is being entered, as Switch Branch is.
+        If AddMode > 0 Then Exit Sub
+        sHelpSele = False
+        Using frmFind As New FindGL
+            frmFind.vochtype.Text = vochtype.Text
+            frmFind.brancode.Text = brancode.Text
+            frmFind.ShowDialog()
+        End Using
+        If sHelpSele Then
+            vochno.Text = sFindVochNo
+            Call InitReco()
+        End If
+    End Sub
+
+    Private Sub cmdPrev_Click(sender As Object, e As EventArgs) Handles cmdPrev.Click
+        Call StepVoucher("select max(vochno) from glmast" & DLLModule.sYearTag & " where brancode=@p0 and vochtype=@p1 and vochno<@p2")
+    End Sub
+
+    Private Sub cmdNext_Click(sender As Object, e As EventArgs) Handles cmdNext.Click
+        Call StepVoucher("select min(vochno) from glmast" & DLLModule.sYearTag & " where brancode=@p0 and vochtype=@p1 and vochno>@p2")
+    End Sub
+
+    ''' <summary>
+    ''' Loads the voucher that the query finds next to the current one; at either end the form
+    ''' stays where it is.
+    ''' </summary>
+    Private Sub StepVoucher(ByVal mStepQuery As String)
+        If AddMode > 0 Then Exit Sub
+        Dim mVochNo As String = getitem(dsnCompType, dsnCompStr, mStepQuery, Val(brancode.Text), vochtype.Text, vochno.Text)
+        If Len(mVochNo) > 0 Then
+            vochno.Text = mVochNo
+            Call InitReco()
+        End If
+    End Sub
+
+    Private Sub cmdRev_Click(sender As Object, e As EventArgs) Handles cmdRev.Click
+        ' Back to view mode on the stored voucher as it was, or an empty form when it was new.
+        If AddMode = VariantType.Empty Then Exit Sub
+        AddMode = VariantType.Empty
+        If CurRec <= 0 Then vochno.Text = ""
+        Call InitReco()
     End Sub
 End Class

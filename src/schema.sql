@@ -15,7 +15,7 @@ create table glmast (brancode int, vochtype varchar(10), vochno varchar(20), voc
 create table gltran (brancode int, vochtype varchar(10), vochno varchar(20), tranno int, vochdate datetime,
   acctcode varchar(20), drcrtype char(1), amount decimal(18,2), refno varchar(30), refdate datetime,
   remarks varchar(255), iscancel int);
-create table icloca (locacode int primary key, locadesc varchar(60), brancode int, locaprefix varchar(10),
+create table icloca (locacode double primary key, locadesc varchar(60), brancode int, locaprefix varchar(10),
   stckacct varchar(20), inactive int, iscancel int);
 create table icitembrands (brandcode int primary key, branddesc varchar(60));
 create table icitemcate (catecode int primary key, catedesc varchar(60));
