@@ -328,6 +328,7 @@ Partial Public Class ICUpdtINT
     End Sub
     Private Sub cmdDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDel.Click
         TabControl1.SelectedTab = TabPage1
+        misErrors = 0
         Dim bret As Boolean = ChckPerd(vochdate.Value)
         If bret = False Then
             Dim mResp As VariantType = MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")

@@ -20,8 +20,8 @@ Partial Public Class ICUpdtINT
 
         Dim mbResult As VariantType
         Dim cansave As Boolean
-        ' misErrors is not reset before this check, so any count it already holds also stops the
-        ' save at the next line.
+        ' A count left by an earlier refused save or delete must not stop this one.
+        misErrors = 0
         cansave = ChckPerd((vochdate.Value))
         If cansave = False Then
             mbResult = MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")

@@ -98,7 +98,7 @@ Partial Public Class ICUpdtINT
 
     Private Sub BDel1_Click(sender As Object, e As EventArgs) Handles BDel1.Click
         If AddMode < 1 Or DataGridView1.CurrentRow Is Nothing Then Exit Sub
-        DataGridView1.Rows.Remove(DataGridView1.CurrentRow)
+        CType(DataGridView1.CurrentRow.DataBoundItem, DataRowView).Delete()
         Call RefrTotal()
     End Sub
 

@@ -20,6 +20,6 @@ insert into icitems (itemcode,itemdesc,packsize,pkngunit,measunit,brandcode,cate
   (103,'Sugar 1KG',10,'CTN','PCS',1,1,'Food','Finished',1);
 insert into ictran (brancode,vochtype,vochno,tranno,vochdate,locacode,itemcode,itemdesc,qty,qtyc,qtyp,
   costqty,costrate,costamnt,stcktran,drcrtype,drcrsign,drqty,dramount,batchid,iscancel) values
-  (1,'OPN','MS2600001',1,'2026-07-01',1,101,'Cooking Oil 1L',240,20,0,240,5,1200,1,'D',1,240,1200,'101_1_1_OPN_1',0),
-  (1,'OPN','MS2600001',2,'2026-07-01',1,102,'Basmati Rice 5KG',80,20,0,80,12.5,1000,1,'D',1,80,1000,'102_1_1_OPN_2',0),
-  (1,'OPN','MS2600001',3,'2026-07-01',2,103,'Sugar 1KG',100,10,0,100,2,200,1,'D',1,100,200,'103_1_2_OPN_3',0);
+  (1,'OPN','OB0001',1,'2026-07-01',1,101,'Cooking Oil 1L',240,20,0,240,5,1200,1,'D',1,240,1200,'101_1_1_OPN_1',0),
+  (1,'OPN','OB0001',2,'2026-07-01',1,102,'Basmati Rice 5KG',80,20,0,80,12.5,1000,1,'D',1,80,1000,'102_1_1_OPN_2',0),
+  (1,'OPN','OB0001',3,'2026-07-01',2,103,'Sugar 1KG',100,10,0,100,2,200,1,'D',1,100,200,'103_1_2_OPN_3',0);
