@@ -29,7 +29,7 @@ Public MustInherit Class FormTest
         DLLModule.sBranCode = "1" : DLLModule.sFormpara = "INT" : DLLModule.sLinkDoc = ""
         DLLModule.sMenudesc = "Inter-Location Transfer" : DLLModule.sCompName = "Sample Traders" : DLLModule.scompnameprint = "Sample Traders"
         DLLModule.dYearStart = Today.AddMonths(-6) : DLLModule.dYearEnd = Today.AddMonths(6)
-        DLLModule.sStockCheck = 0 : DLLModule.sReportLimitDays = 0 : DLLModule.stopfindnumbers = "" : DLLModule.sFindAutoRefr = True
+        DLLModule.sStockCheck = 0 : DLLModule.sReportLimitDays = 0 : DLLModule.stopfindnumbers = "500" : DLLModule.sFindAutoRefr = True
         DLLModule.sComponentPath = Path.GetDirectoryName(GetType(ICUpdtINT).Assembly.Location)
     End Sub
 
@@ -115,22 +115,23 @@ Public Class Modals
     Public ReadOnly Windows As New Queue(Of Action(Of Form))
     Public Reply As String = "Yes"
     Private WithEvents Watch As New Timer With {.Interval = 30, .Enabled = True}
+    Private ReadOnly mSeen As New HashSet(Of Form)
 
     Private Sub Watch_Tick(sender As Object, e As EventArgs) Handles Watch.Tick
-        For Each mForm As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not mForm.Modal OrElse Not mForm.Visible Then Continue For
-            Watch.Stop()
-            If mForm.GetType.Name = "MessageBoxForm" Then
-                Messages.Add(mForm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mForm))
-                Dim mOffered As Boolean = mForm.Controls.OfType(Of Button)().Any(Function(b) b.Text.Replace("&", "") = Reply)
-                mForm.DialogResult = If(mOffered, [Enum].Parse(GetType(DialogResult), Reply), DialogResult.OK)
-            ElseIf Windows.Count > 0 Then
-                Windows.Dequeue()(mForm)
-            Else
-                mForm.Close()
-            End If
-            Watch.Start()
-        Next
+        Dim mForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+        ' A window is answered from the tick after the one that first saw it, once its Load has run.
+        If mForm Is Nothing OrElse mSeen.Add(mForm) Then Return
+        Watch.Stop()
+        If mForm.GetType.Name = "MessageBoxForm" Then
+            Messages.Add(mForm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mForm))
+            Dim mOffered As Boolean = mForm.Controls.OfType(Of Button)().Any(Function(b) b.Text.Replace("&", "") = Reply)
+            mForm.DialogResult = If(mOffered, [Enum].Parse(GetType(DialogResult), Reply), DialogResult.OK)
+        ElseIf Windows.Count > 0 Then
+            Windows.Dequeue()(mForm)
+        Else
+            mForm.Close()
+        End If
+        Watch.Start()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
