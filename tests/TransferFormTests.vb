@@ -342,4 +342,16 @@ Public Class TransferFormTests
             Assert.True(Form.IsDisposed)
         Next
     End Sub
+    <Fact>
+    Public Sub Enter_InAFieldIsTakenAsTab()
+        ' The Tab itself goes out through SendKeys, which Mono delivers only to the window that a
+        ' window manager made active; the test checks that Enter is taken for it.
+        Open()
+        Form.cmdNew.PerformClick()
+        Dim ProcessKey = Function(mControl As Control) Form.GetType.GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Form, New Object() {Message.Create(mControl.Handle, &H100, New IntPtr(Keys.Return), IntPtr.Zero), Keys.Return})
+        Form.remarks.Focus()
+        Assert.True(ProcessKey(Form.remarks))
+        Form.DataGridView1.Focus()
+        Assert.False(ProcessKey(Form.DataGridView1))
+    End Sub
 End Class
