@@ -116,6 +116,13 @@ Public Class FinderTests
             End Sub)
         Assert.Equal(mSecond, sHelpText)
 
+        Run(Sub(w)
+                Grid(w).Rows(2).Selected = True
+                Raise(Grid(w), "OnScroll", New ScrollEventArgs(ScrollEventType.SmallIncrement, 1))
+                DirectCast(w.Controls.Find("cmdOK", True)(0), Button).PerformClick()
+            End Sub)
+        Assert.Equal(mSecond, sHelpText)
+
         Run(Sub(w) DirectCast(w.Controls.Find("cmdCan", True)(0), Button).PerformClick())
         Assert.False(sHelpSele)
 
