@@ -145,7 +145,6 @@ Partial Public Class ICUpdtINT
     ''' stays where it is.
     ''' </summary>
     Private Sub StepVoucher(ByVal mStepQuery As String)
-        If AddMode > 0 Then Exit Sub
         Dim mVochNo As String = getitem(dsnCompType, dsnCompStr, mStepQuery, Val(brancode.Text), vochtype.Text, vochno.Text)
         If Len(mVochNo) > 0 Then
             vochno.Text = mVochNo

@@ -38,7 +38,7 @@ Namespace Global.IAS.ADMIN
         ''' </summary>
         Public Function getitem(ByVal mType As String, ByVal mConnStr As String, ByVal mQuery As String, ByVal ParamArray mValues() As Object) As String
             Dim dtable As DataTable = getdata(mType, mConnStr, mQuery, mValues)
-            If dtable.Rows.Count < 1 OrElse dtable.Columns.Count < 1 OrElse IsDBNull(dtable.Rows(0)(0)) Then Return ""
+            If dtable.Rows.Count < 1 OrElse IsDBNull(dtable.Rows(0)(0)) Then Return ""
             Return dtable.Rows(0)(0).ToString
         End Function
 
