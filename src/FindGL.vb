@@ -25,7 +25,7 @@ Public Class FindGL
 
                 ' The exact class name is matched, so subclasses of these controls keep the
                 ' default Enter handling.
-                Select Case Me.ActiveControl.GetType.Name.Trim.ToString.ToUpper
+                Select Case Me.ActiveControl?.GetType.Name.Trim.ToString.ToUpper
                     Case "TextBox".ToUpper
                         SendKeys.Send("{tab}")
                         Return True
@@ -113,16 +113,15 @@ Public Class FindGL
         End If
         mFindQuery = mFindQuery + "order by a.vochno,b.tranno "
         If Len(Trim(mTopFindNumbers)) > 0 Then
-            ' Any text in the query equal to mTopFindNumbers is removed before the cap is spliced
-            ' in after "select ".
-            mFindQuery = Trim(Replace(mFindQuery, mTopFindNumbers, ""))
+            ' A cap already spliced in after "select " is removed before it is spliced in again.
+            mFindQuery = Trim(Replace(mFindQuery, "select top " + mTopFindNumbers, "select ", 1, 1))
         End If
 
         ' Only the first search on this form is capped to mTopFindNumbers rows. After mTopFindSw
         ' becomes 1, every later search returns all matching rows.
         If mTopFindSw <= 0 Then
             mTopFindSw = 1
-            mFindQuery = Trim(Replace(mFindQuery, "select ", "select top " + mTopFindNumbers) + " ")
+            mFindQuery = Trim(Replace(mFindQuery, "select ", "select top " + mTopFindNumbers, 1, 1) + " ")
         End If
 
 

@@ -93,8 +93,10 @@ Public Class FindVoucher
         With DataGridView1
             If .SelectedRows.Count > 0 Then
                 If .SelectedRows(0).Index <> .Rows.Count - 1 Then
-                    TextBox2.Text = .SelectedRows(0).Cells(1).Value
-                    TextBox1.Text = .SelectedRows(0).Cells(1).Value
+                    ' TextBox1 requeries and moves the current row, so the pick is read first.
+                    Dim mVochNo As String = .SelectedRows(0).Cells(1).Value
+                    TextBox1.Text = mVochNo
+                    TextBox2.Text = mVochNo
                 End If
             End If
             ' The dialog closes even with no selected row, returning whatever TextBox2 already
@@ -179,6 +181,7 @@ Public Class FindVoucher
         dtHelpData = New DataTable("HelpData")
         dtHelpData = getdata(dsnCompType, dsnCompStr, sHelpRSet)
         DataGridView1.DataSource = dtHelpData.DefaultView
+        If DataGridView1.Rows.Count = 0 Then TextBox2.Text = ""
     End Sub
 
     Private Sub DataGridView1_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.RowEnter

@@ -26,7 +26,7 @@ Module ICModule
         ' sYearTag selects the transaction table for the current year.
         mQuery = mQuery & "from ictran" & sYearTag & " "
         mQuery = mQuery & "where (iscancel is null or iscancel<=0) and isnull(stcktran,0)>=1 "
-        mQuery = mQuery & "and itemcode=" & m_itemcode & " "
+        mQuery = mQuery & "and brancode=" & m_brancode & " and itemcode=" & m_itemcode & " "
         ' Doubling quotes keeps a voucher type or number that contains an apostrophe inside its
         ' string literal.
         mQuery = mQuery & "and not (vochtype='" & Replace(m_vochtype, "'", "''") & "' and vochno='" & Replace(m_vochno, "'", "''") & "') "

@@ -87,10 +87,10 @@ Partial Public Class ICUpdtINT
             AddMode = VariantType.Empty
             If Len(Trim(vochno.Text)) <> 0 Then
                 mQuery = "Select vochtype,vochno,vochdate From glmast" & DLLModule.sYearTag & " where brancode=" & Val(brancode.Text) & _
-                " and vochtype='" & vochtype.Text & "' and vochno='" & vochno.Text & "' "
+                " and vochtype=@p0 and vochno=@p1 "
 
                 Dim dbo As DataTable = Nothing
-                dbo = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery)
+                dbo = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
 
                 If dbo.Rows.Count >= 1 Then 'record exist, go to edit
                     CurRec = VariantType.Null
@@ -115,10 +115,10 @@ Partial Public Class ICUpdtINT
                 If Len(Trim(vochno.Text)) > 0 Then
                     InitPosting()
                     mQuery = "Select * from glmast" & DLLModule.sYearTag & " where brancode=" & Val(brancode.Text) & " and "
-                    mQuery = mQuery & "vochtype='" & vochtype.Text & "' and vochno='" & vochno.Text & "' "
+                    mQuery = mQuery & "vochtype=@p0 and vochno=@p1 "
 
                     Dim dbo As DataTable = Nothing
-                    dbo = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery)
+                    dbo = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
 
                     If dbo.Rows.Count > 0 Then
                         If IsDBNull(dbo.Rows(0)("isCancel")) Then
@@ -179,11 +179,11 @@ Partial Public Class ICUpdtINT
         mQuery = "select count(*) as cnt from icbatchtran a "
         mQuery = mQuery & "where (a.iscancel is null or a.iscancel<=0) and "
         mQuery = mQuery & "exists(select 1 from ictran x where (x.iscancel is null or x.iscancel<=0) and x.brancode=" & Val(brancode.Text) & " "
-        mQuery = mQuery & "and x.vochtype='" & Trim(vochtype.Text) & "' and x.vochno='" & Trim(vochno.Text) & "' and x.itemcode=a.itemcode and x.batchid=a.batchid "
+        mQuery = mQuery & "and x.vochtype=@p0 and x.vochno=@p1 and x.itemcode=a.itemcode and x.batchid=a.batchid "
         mQuery = mQuery & ") "
 
         Dim dbo1 As DataTable
-        dbo1 = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery)
+        dbo1 = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, Trim(vochtype.Text), Trim(vochno.Text))
         If dbo1.Rows.Count >= 1 Then
             If IsDBNull(dbo1.Rows(0)("cnt")) Then
             Else
@@ -361,35 +361,37 @@ Partial Public Class ICUpdtINT
             If mAnswer = MsgBoxResult.Yes Then
                 misErrors = VariantType.Empty
                 mErrMessage = ""
+                DBFunctions.BeginTrans(DBFunctions.dsnCompType, DBFunctions.dsnCompStr)
                 mQuery = "Update ictran" & DLLModule.sYearTag & " set "
                 mQuery = mQuery & "iscancel=1 "
-                mQuery = mQuery & "Where vochtype='" & vochtype.Text & "' and vochno='" & vochno.Text & "' and brancode=" & Val(brancode.Text) & " "
-                mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery)
+                mQuery = mQuery & "Where vochtype=@p0 and vochno=@p1 and brancode=" & Val(brancode.Text) & " "
+                mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
                 If Len(Trim(mErrMessage)) <= 0 Then
                     mQuery = "Update gltran" & DLLModule.sYearTag & " set "
                     mQuery = mQuery & "iscancel=1 "
-                    mQuery = mQuery & "Where vochtype='" & vochtype.Text & "' and vochno='" & vochno.Text & "' and brancode=" & Val(brancode.Text) & " "
-                    mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery)
+                    mQuery = mQuery & "Where vochtype=@p0 and vochno=@p1 and brancode=" & Val(brancode.Text) & " "
+                    mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
                 End If
                 If Len(Trim(mErrMessage)) <= 0 Then
                     mQuery = "Update glmast" & DLLModule.sYearTag & " set "
                     mQuery = mQuery & "iscancel=1," 'save iscancel info
-                    mQuery = mQuery & "cancuser='" & sUserId & "',"
-                    mQuery = mQuery & "cancdate='" & Format(Now, "yyyy/MM/dd hh:mm") & "' "
-                    mQuery = mQuery & "Where vochtype='" & vochtype.Text & "' and vochno='" & vochno.Text & "' and brancode=" & Val(brancode.Text) & " "
-                    mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery)
+                    mQuery = mQuery & "cancuser=@p2,"
+                    mQuery = mQuery & "cancdate='" & Format(Now, "yyyy/MM/dd HH:mm") & "' "
+                    mQuery = mQuery & "Where vochtype=@p0 and vochno=@p1 and brancode=" & Val(brancode.Text) & " "
+                    mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text, sUserId)
                 End If
                 If Len(Trim(mErrMessage)) <= 0 Then
                     mQuery = "Update ICBatchMast" & DLLModule.sYearTag & " set "
-                    mQuery = mQuery & "iscancel=1 Where vochtype='" & vochtype.Text & "' and vochno='" & vochno.Text & "' and brancode=" & Val(brancode.Text) & " "
-                    mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery)
+                    mQuery = mQuery & "iscancel=1 Where vochtype=@p0 and vochno=@p1 and brancode=" & Val(brancode.Text) & " "
+                    mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
                 End If
                 If Len(Trim(mErrMessage)) <= 0 Then
                     mQuery = "Update ICBatchTran" & DLLModule.sYearTag & " set "
-                    mQuery = mQuery & "iscancel=1 Where vochtype='" & vochtype.Text & "' and vochno='" & vochno.Text & "' and brancode=" & Val(brancode.Text) & " "
-                    mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery)
+                    mQuery = mQuery & "iscancel=1 Where vochtype=@p0 and vochno=@p1 and brancode=" & Val(brancode.Text) & " "
+                    mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
                 End If
-                Call ADGLLink.RemoveGLLink(brancode.Text, vochtype.Text, vochno.Text)
+                If Len(Trim(mErrMessage)) <= 0 Then mErrMessage = ADGLLink.RemoveGLLink(brancode.Text, vochtype.Text, vochno.Text)
+                mErrMessage = DBFunctions.EndTrans(mErrMessage)
                 If Len(Trim(mErrMessage)) > 0 Then
                     misErrors = misErrors + 1
                     txtMessage.Text = mErrMessage

@@ -12,7 +12,7 @@ Partial Class ICUpdtINT
         If keycode = Windows.Forms.Keys.Return Then
             ' Only if the active control is an 
             ' Entry Box
-            Select Case ActiveControl.GetType.Name.Trim().ToString.ToUpper
+            Select Case ActiveControl?.GetType.Name.Trim().ToString.ToUpper
                 Case "NumericUpDown".ToUpper
                     SendKeys.Send("{tab}")
                     Return True

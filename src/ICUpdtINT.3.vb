@@ -93,13 +93,13 @@ Partial Public Class ICUpdtINT
 
         ' The header row is inserted only when missing, with docstatus OPEN. The update below
         ' fills the remaining fields for both new and existing vouchers.
-        If check_tranexist(dsnCompType, dsnCompStr, "glmast", mQuery) = True Then
+        If check_tranexist(dsnCompType, dsnCompStr, "glmast" & sYearTag, mQuery) = True Then
         Else
-            mQuery = "Insert Into glmast(brancode,vochtype,vochno,"
+            mQuery = "Insert Into glmast" & sYearTag & "(brancode,vochtype,vochno,"
             mQuery = mQuery & "iscancel,cancuser,cancdate,entruser,entrdate,docstatus) "
             mQuery = mQuery & "Values(" & Val(brancode.Text) & ",'" & SqlLiteral(vochtype.Text) & "',"
             mQuery = mQuery & "'" & SqlLiteral(Trim(vochno.Text)) & "',"
-            mQuery = mQuery & "0,'','','" & SqlLiteral(sUserId) & "','" & Format(Now, "yyyyMMdd hh:mm") & "','OPEN'"
+            mQuery = mQuery & "0,'','','" & SqlLiteral(sUserId) & "','" & Format(Now, "yyyyMMdd HH:mm") & "','OPEN'"
             mQuery = mQuery & ")"
 
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
@@ -128,7 +128,7 @@ Partial Public Class ICUpdtINT
 
             mQuery = mQuery & "iscancel=0,cancuser='',cancdate=null,"
             mQuery = mQuery & "updtuser='" & SqlLiteral(sUserId) & "',"
-            mQuery = mQuery & "updtdate='" & Format(Now, "yyyy/MM/dd hh:mm") & "' where "
+            mQuery = mQuery & "updtdate='" & Format(Now, "yyyy/MM/dd HH:mm") & "' where "
             mQuery = mQuery & "brancode=" & Val(brancode.Text) & " and vochtype='" & SqlLiteral(vochtype.Text) & "' and vochno='" & SqlLiteral(vochno.Text) & "' "
 
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)

@@ -41,7 +41,7 @@ Partial Public Class ICUpdtINT
                 End If
                 ' Val() turns the typed code into a number before it goes into the SQL, so
                 ' non-numeric text becomes 0 and matches no location.
-                mQuery = "Select * from icloca" & sYearTag & " "
+                mQuery = "Select * from icloca "
                 mQuery = mQuery & "where (iscancel is null or iscancel<=0) and brancode=" & Val(brancode.Text) & " "
                 mQuery = mQuery & "and (inactive is null or inactive<=0) "
                 mQuery = mQuery & "and locacode=" & Val(DataGridView1.CurrentRow.Cells("locacode").Value) & " "

@@ -35,7 +35,7 @@ Public Class FinderTests
         Open()
         Dim mFirst As String = SaveNew("101")
         Dim mSecond As String = SaveNew("102")
-        Exec("update gltran set refno='R-7',remarks='late stock' where vochno='" & mFirst & "' and drcrtype='C'")
+        Exec("update gltran set refno='R-7',remarks='late stock, lot 3 kept' where vochno='" & mFirst & "' and drcrtype='C'")
         Exec("insert into glmast (brancode,vochtype,vochno,vochdate) values (1,'INT','MS0000001','" & Format(Today.AddDays(-60), "yyyy-MM-dd") & "')")
         DLLModule.stopfindnumbers = "3 "
         Using mFind As New FindGL
@@ -55,6 +55,9 @@ Public Class FinderTests
             Assert.Equal({mFirst}, Column(mFind.FindGrid, 0))
             mFind.findrefno.Text = ""
             mFind.findremarks.Text = "late"
+            Assert.Equal({mFirst}, Column(mFind.FindGrid, 0))
+            ' The cap's digits in a search text stay as typed.
+            mFind.findremarks.Text = "lot 3 kept"
             Assert.Equal({mFirst}, Column(mFind.FindGrid, 0))
             mFind.findremarks.Text = ""
             Assert.Contains("MS0000001", Column(mFind.FindGrid, 0))
@@ -110,6 +113,9 @@ Public Class FinderTests
         Assert.True(sHelpSele)
         Assert.Equal(mFirst, sHelpText)
 
+        ' The double-clicked voucher is returned even when its number also stands in another
+        ' entry's account description.
+        Exec("update glaccts set acctdesc=concat(acctdesc,' " & mSecond & "') where acctcode=1101")
         Run(Sub(w)
                 Grid(w).Rows(2).Selected = True
                 Raise(Grid(w), "OnDoubleClick", EventArgs.Empty)

@@ -30,7 +30,7 @@ Public MustInherit Class FormTest
         DLLModule.sMenudesc = "Inter-Location Transfer" : DLLModule.sCompName = "Sample Traders" : DLLModule.scompnameprint = "Sample Traders"
         DLLModule.dYearStart = Today.AddMonths(-6) : DLLModule.dYearEnd = Today.AddMonths(6)
         DLLModule.sStockCheck = 0 : DLLModule.sReportLimitDays = 0 : DLLModule.stopfindnumbers = "500" : DLLModule.sFindAutoRefr = True
-        DLLModule.sComponentPath = Path.GetDirectoryName(GetType(ICUpdtINT).Assembly.Location)
+        DLLModule.sComponentPath = Path.GetDirectoryName(GetType(ICUpdtINT).Assembly.Location) : DLLModule.sYearTag = ""
     End Sub
 
     Private Shared Function FindRoot(ByVal mDir As String) As String

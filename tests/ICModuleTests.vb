@@ -7,9 +7,9 @@ Public Class ICModuleTests
 
     <Fact>
     Public Sub GetCostRate_WeightsLiveStockRowsLeavingOutTheVoucher()
-        Exec("insert into ictran (vochtype,vochno,itemcode,qty,costamnt,drcrsign,stcktran,iscancel) values " &
-             "('REC','R1',201,10,1000,1,1,0),('ISS','I1',201,2,200,-1,1,0),('REC','R2',201,5,800,1,1,0)," &
-             "('REC','R3',201,50,50,1,1,1),('REC','R4',201,50,50,1,0,0)")
+        Exec("insert into ictran (brancode,vochtype,vochno,itemcode,qty,costamnt,drcrsign,stcktran,iscancel) values " &
+             "(1,'REC','R1',201,10,1000,1,1,0),(1,'ISS','I1',201,2,200,-1,1,0),(1,'REC','R2',201,5,800,1,1,0)," &
+             "(1,'REC','R3',201,50,50,1,1,1),(1,'REC','R4',201,50,50,1,0,0),(2,'REC','R5',201,50,50,1,1,0)")
         Assert.Equal(123.0769D, GetCostRate(1, 201, "INT", "X"))
         Assert.Equal(100D, GetCostRate(1, 201, "REC", "R2"))
         Assert.Equal(0D, GetCostRate(1, 202, "INT", "X"))

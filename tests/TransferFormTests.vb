@@ -55,6 +55,18 @@ Public Class TransferFormTests
     End Sub
 
     <Fact>
+    Public Sub Open_AndDelete_AVoucherNumberHoldingAQuote()
+        Exec("insert into glmast (brancode,vochtype,vochno,vochdate,remarks,iscancel) values (1,'INT','MS''7','" & Format(Today, "yyyy-MM-dd") & "','kept',0)")
+        Exec("insert into ictran (brancode,vochtype,vochno,tranno,itemcode,qty,drcrtype,iscancel) values (1,'INT','MS''7',1,101,4,'C',0)")
+        Open("MS'7")
+        Assert.Equal("kept", Form.remarks.Text)
+        Assert.Equal(1, Form.DataGridView1.Rows.Count)
+        Form.cmdDel.PerformClick()
+        Assert.Equal({"Are You Sure, Cancel this document ?", "Document Cancelled Seccessfully!"}, Modals.Messages)
+        Assert.Equal("1|1|ADMIN", Rows("select concat(a.iscancel,'|',b.iscancel,'|',a.cancuser) from glmast a join ictran b on b.vochno=a.vochno").Rows(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub New_ShowsNewNumberTodayAndEditableLines()
         Open()
         Form.cmdNew.PerformClick()
@@ -147,6 +159,20 @@ Public Class TransferFormTests
         Assert.False(Form.cmdSav.Enabled)
         Assert.True(Form.DataGridView1.ReadOnly)
         Assert.Empty(Modals.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub Save_IntoTheTaggedYearsTables()
+        For Each mTable As String In {"glmast", "gltran", "ictran", "icbatchmast", "icbatchtran", "icitems"}
+            Exec("create table " & mTable & "25 like " & mTable)
+        Next
+        Exec("insert into icitems25 select * from icitems")
+        DLLModule.sYearTag = "25"
+        Open()
+        Dim mVochNo As String = SaveNew("101")
+        Assert.Equal("1|2", Rows("select concat(locacode,'|',tolocacode) from glmast25 where vochno='" & mVochNo & "'").Rows(0)(0))
+        Assert.Equal(0, Rows("select * from glmast").Rows.Count)
+        Assert.Equal(2, Rows("select * from ictran25").Rows.Count)
     End Sub
 
     <Fact>
@@ -245,7 +271,7 @@ Public Class TransferFormTests
     End Sub
 
     <Fact>
-    Public Sub Delete_RefusedOnNoAndInAPostedPeriod()
+    Public Sub Delete_RefusedOnNoInAPostedPeriodAndOnAFailedStep()
         Open()
         Dim mVochNo As String = SaveNew("101")
         Modals.Reply = "No"
@@ -256,6 +282,17 @@ Public Class TransferFormTests
         Assert.Equal({"Are You Sure, Cancel this document ?", "Cannot delete transactions in Posted Period"}, Modals.Messages)
         Assert.Equal(mVochNo, Form.vochno.Text)
         Assert.Equal(0, Rows("select * from ictran where vochno='" & mVochNo & "' and iscancel=1").Rows.Count)
+        Assert.Equal(2, Rows("select * from gltran where vochno='" & mVochNo & "'").Rows.Count)
+
+        ' After the refusal the question comes again; a step that then fails leaves the voucher,
+        ' its lines and its ledger lines as they were.
+        Exec("update adposting set postdate=''")
+        Exec("alter table icbatchtran drop column iscancel")
+        Form.cmdDel.PerformClick()
+        Assert.Equal("Are You Sure, Cancel this document ?", Modals.Messages(2))
+        Assert.StartsWith("Cancellation Failed ...... ", Modals.Messages(3))
+        Assert.Equal(0, Rows("select * from ictran where vochno='" & mVochNo & "' and iscancel=1").Rows.Count)
+        Assert.Equal(0, Rows("select * from glmast where vochno='" & mVochNo & "' and iscancel=1").Rows.Count)
         Assert.Equal(2, Rows("select * from gltran where vochno='" & mVochNo & "'").Rows.Count)
     End Sub
 
@@ -347,8 +384,10 @@ Public Class TransferFormTests
         ' The Tab itself goes out through SendKeys, which Mono delivers only to the window that a
         ' window manager made active; the test checks that Enter is taken for it.
         Open()
-        Form.cmdNew.PerformClick()
         Dim ProcessKey = Function(mControl As Control) Form.GetType.GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Form, New Object() {Message.Create(mControl.Handle, &H100, New IntPtr(Keys.Return), IntPtr.Zero), Keys.Return})
+        ' Before any field has the focus, Enter is left to the form.
+        Assert.False(ProcessKey(Form))
+        Form.cmdNew.PerformClick()
         Form.remarks.Focus()
         Assert.True(ProcessKey(Form.remarks))
         Form.DataGridView1.Focus()

@@ -13,6 +13,10 @@ Namespace Global.IAS.ADMIN
     Public Module DBFunctions
         Public dsnCompType As String = "MYSQL"
         Public dsnCompStr As String = ""
+        ' The connection and transaction that BeginTrans opens; exec_sql runs on them until
+        ' EndTrans.
+        Private mTranConn As MySqlConnection
+        Private mTrans As MySqlTransaction
 
         ''' <summary>
         ''' The rows of a query. A failed query shows the database's message and returns an empty
@@ -47,6 +51,10 @@ Namespace Global.IAS.ADMIN
         ''' </summary>
         Public Function exec_sql(ByVal mType As String, ByVal mConnStr As String, ByVal mQuery As String, ByVal ParamArray mValues() As Object) As String
             Try
+                If mTranConn IsNot Nothing Then
+                    NewCommand(mTranConn, mQuery, mValues).ExecuteNonQuery()
+                    Return ""
+                End If
                 Using conn As New MySqlConnection(mConnStr)
                     conn.Open()
                     NewCommand(conn, mQuery, mValues).ExecuteNonQuery()
@@ -58,6 +66,38 @@ Namespace Global.IAS.ADMIN
         End Function
 
         ''' <summary>
+        ''' Opens a transaction: the exec_sql calls up to EndTrans stand or fall together. When
+        ''' the database cannot be reached, each exec_sql reports it as it does without one.
+        ''' </summary>
+        Public Sub BeginTrans(ByVal mType As String, ByVal mConnStr As String)
+            Try
+                mTranConn = New MySqlConnection(mConnStr)
+                mTranConn.Open()
+                mTrans = mTranConn.BeginTransaction()
+            Catch ex As Exception
+                mTranConn.Dispose()
+                mTranConn = Nothing
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' Ends the transaction: commits it when mErrMessage is empty, else rolls it back. Returns
+        ''' mErrMessage, or the database's message when the commit fails.
+        ''' </summary>
+        Public Function EndTrans(ByVal mErrMessage As String) As String
+            If mTranConn Is Nothing Then Return mErrMessage
+            Try
+                If Len(Trim(mErrMessage)) = 0 Then mTrans.Commit() Else mTrans.Rollback()
+            Catch ex As Exception
+                mErrMessage = ex.Message
+            Finally
+                mTranConn.Dispose()
+                mTranConn = Nothing
+            End Try
+            Return mErrMessage
+        End Function
+
+        ''' <summary>
         ''' Whether a row of the table meets the condition.
         ''' </summary>
         Public Function check_tranexist(ByVal mType As String, ByVal mConnStr As String, ByVal mTable As String, ByVal mCond As String) As Boolean
@@ -66,6 +106,7 @@ Namespace Global.IAS.ADMIN
 
         Private Function NewCommand(ByVal conn As MySqlConnection, ByVal mQuery As String, ByVal mValues() As Object) As MySqlCommand
             Dim cmd As New MySqlCommand(AdaptSql(mQuery), conn)
+            If conn Is mTranConn Then cmd.Transaction = mTrans
             For i As Integer = 0 To mValues.Length - 1
                 cmd.Parameters.AddWithValue("@p" & i, mValues(i))
             Next
