@@ -75,7 +75,7 @@ Namespace Global.IAS.ADMIN
                 mTranConn.Open()
                 mTrans = mTranConn.BeginTransaction()
             Catch ex As Exception
-                mTranConn.Dispose()
+                mTranConn?.Dispose()
                 mTranConn = Nothing
             End Try
         End Sub
