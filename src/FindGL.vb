@@ -41,7 +41,7 @@ Public Class FindGL
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
-    Private Sub GLTranlist_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FindGL_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         AutoRefresh.Checked = sFindAutoRefr
 
 
@@ -50,7 +50,7 @@ Public Class FindGL
         End If
     End Sub
 
-    Private Sub GLTranlist_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    Private Sub FindGL_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         Me.Cursor = Cursors.Default
 
     End Sub

@@ -90,7 +90,7 @@ Public Class FindVoch
         End With
     End Sub
 
-    Private Sub DataGridView1_DoubleClick1(sender As Object, e As System.EventArgs) Handles DataGridView1.DoubleClick
+    Private Sub DataGridView1_DoubleClick(sender As Object, e As System.EventArgs) Handles DataGridView1.DoubleClick
         With DataGridView1
             If .SelectedRows.Count > 0 Then
                 If .SelectedRows(0).Index <> .Rows.Count - 1 Then
@@ -136,7 +136,7 @@ Public Class FindVoch
         Me.Close()
     End Sub
 
-    Private Sub cmdext_Click(sender As Object, e As System.EventArgs) Handles cmdCan.Click
+    Private Sub cmdCan_Click(sender As Object, e As System.EventArgs) Handles cmdCan.Click
         sHelpSele = False
         sHelpText = ""
         Me.Close()

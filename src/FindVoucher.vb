@@ -4,7 +4,7 @@ Public Class FindVoucher
     Private helpacti As Integer
     Dim colwidth As Integer
 
-    Private Sub frmFindVoch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FindVoucher_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         helpacti = 0
         ' The flag starts false, so closing through the title bar reports no selection.
         sHelpSele = False
@@ -51,7 +51,7 @@ Public Class FindVoucher
 
     End Sub
 
-    Private Sub frmFindVoch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub FindVoucher_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         TextBox1.Focus()
     End Sub
 
@@ -89,7 +89,7 @@ Public Class FindVoucher
     End Sub
 
 
-    Private Sub DataGridView1_DoubleClick1(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.DoubleClick
+    Private Sub DataGridView1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.DoubleClick
         With DataGridView1
             If .SelectedRows.Count > 0 Then
                 If .SelectedRows(0).Index <> .Rows.Count - 1 Then
@@ -138,7 +138,7 @@ Public Class FindVoucher
         Me.Close()
     End Sub
 
-    Private Sub cmdext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCan.Click
+    Private Sub cmdCan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCan.Click
         sHelpSele = False
         sHelpText = ""
         Me.Close()
@@ -156,7 +156,7 @@ Public Class FindVoucher
         End If
     End Sub
 
-    Private Sub frmFindVoch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub FindVoucher_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.Enter Then
             sHelpSele = True
             sHelpText = TextBox2.Text

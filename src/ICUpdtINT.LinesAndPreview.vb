@@ -189,8 +189,8 @@ Partial Public Class ICUpdtINT
         ' stock shown.
         mQuery = mQuery & "and a.vochdate<='" & Format(vochdate.Value, sDtQuery) & "' "
         mQuery = mQuery & "group by a.brancode,a.locacode,b.locadesc order by a.brancode,a.locacode "
-        Dim Dataset2 As DataTable = getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery)
-        GridStock.DataSource = Dataset2
+        Dim dtStock As DataTable = getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery)
+        GridStock.DataSource = dtStock
         GridStock.Refresh()
         With GridStock
             ' These column names exist only because of the aliases in the query above; renaming an
@@ -221,15 +221,15 @@ Partial Public Class ICUpdtINT
     End Sub
     '
     Private Sub cmdSwBranch_Click(sender As Object, e As EventArgs) Handles cmdSwBranch.Click
-        Dim mbranname As String
+        Dim mNewBranCode As String
         ' Switching branch is refused while a record is being entered, so unsaved lines are not
         ' lost.
         If AddMode > 0 Then Exit Sub
-        mbranname = ""
-        mbranname = HelpModule.HelpShow("brancode", Name, brancode.Text, "brancode", Val(brancode.Text), "")
+        mNewBranCode = ""
+        mNewBranCode = HelpModule.HelpShow("brancode", Name, brancode.Text, "brancode", Val(brancode.Text), "")
         ' An empty lookup result leaves the current branch in place.
-        If Len(Trim(mbranname)) > 0 Then
-            brancode.Text = mbranname
+        If Len(Trim(mNewBranCode)) > 0 Then
+            brancode.Text = mNewBranCode
             Dim mbrancode As Integer = Val(brancode.Text)
             ' The branch code is passed through Val(), so only a number reaches the SQL.
             Dim mbrandesc As String = getitem(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, "select brandesc from adbranches where brancode=" & Val(brancode.Text) & "")
@@ -252,7 +252,7 @@ Partial Public Class ICUpdtINT
         Call Me.Close()
     End Sub
     Private Sub RefrPrnt(destout As Integer)
-        Dim htmlFilePath As String
+        Dim htmlContent As String
         TabControl1.SelectedTab = TabPage1
         Me.Cursor = Cursors.AppStarting
         '
@@ -282,20 +282,20 @@ Partial Public Class ICUpdtINT
         cmdstr = cmdstr & "and a.vochtype='" & Replace(vochtype.Text, "'", "''") & "' "
         cmdstr = cmdstr & "and a.vochno='" & Replace(vochno.Text, "'", "''") & "' "
         cmdstr = cmdstr & "order by b.tranno"
-        Dim RptDataset2 As New DataTable("RptTable")
-        RptDataset2 = getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, cmdstr)
+        Dim dtReport As New DataTable("RptTable")
+        dtReport = getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, cmdstr)
         ' If the stored document has no rows, the preview is not shown; this result set is used
         ' only as that check.
-        If RptDataset2.Rows.Count <= 0 Then
+        If dtReport.Rows.Count <= 0 Then
             Me.Cursor = Cursors.Default
             MsgBox("Data not exist for selected criteria")
             Exit Sub
         End If
         Me.Cursor = Cursors.Default
-        htmlFilePath = ""
+        htmlContent = ""
         ' The preview is built from the current grid and form fields, not from the rows fetched
         ' above. The returned string is the HTML markup itself.
-        htmlFilePath = ConvertToHtmlFile()
+        htmlContent = ConvertToHtml()
         Me.Cursor = Cursors.Default
         '
         Dim shwHtml As New ShowHTMLRpt
@@ -304,7 +304,7 @@ Partial Public Class ICUpdtINT
             .doctype.Text = vochtype.Text
             .docno.Text = vochno.Text
             ' The markup is loaded directly as DocumentText, so no file is written or read.
-            .WebBrowser1.DocumentText = htmlFilePath
+            .WebBrowser1.DocumentText = htmlContent
             ' Modal, so this form waits until the preview is closed.
             .ShowDialog()
         End With
@@ -313,29 +313,29 @@ Partial Public Class ICUpdtINT
         Call RefrPrnt(1)
     End Sub
 
-    Private Sub locadesc_SelectedIndexChanged(sender As Object, e As EventArgs) Handles fromlocadesc.SelectedIndexChanged
+    Private Sub fromlocadesc_SelectedIndexChanged(sender As Object, e As EventArgs) Handles fromlocadesc.SelectedIndexChanged
         If AddMode < 1 Then Exit Sub
-        Dim cmbstr As String
+        Dim mLocaPrefix As String
         ' The location code is taken from the combo's bound value; the prefix then comes from
         ' icloca, with '' when no prefix is set.
         fromlocacode.Text = Me.fromlocadesc.SelectedValue
-        cmbstr = getitem(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, "select top 1 isnull(locaprefix,'') as locaprefix from icloca where isnull(iscancel,0)<=0 and locacode=" & Val(fromlocacode.Text) & "")
-        fromlocaprefix.Text = cmbstr
+        mLocaPrefix = getitem(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, "select top 1 isnull(locaprefix,'') as locaprefix from icloca where isnull(iscancel,0)<=0 and locacode=" & Val(fromlocacode.Text) & "")
+        fromlocaprefix.Text = mLocaPrefix
     End Sub
     '
     Private Sub tolocadesc_SelectedIndexChanged(sender As Object, e As EventArgs) Handles tolocadesc.SelectedIndexChanged
         If AddMode < 1 Then Exit Sub
-        Dim cmbstr As String
+        Dim mLocaPrefix As String
         ' Same lookup as for the source location, applied to the destination.
         tolocacode.Text = Me.tolocadesc.SelectedValue
-        cmbstr = getitem(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, "select top 1 isnull(locaprefix,'') as locaprefix from icloca where isnull(iscancel,0)<=0 and locacode=" & Val(tolocacode.Text) & "")
-        tolocaprefix.Text = cmbstr
+        mLocaPrefix = getitem(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, "select top 1 isnull(locaprefix,'') as locaprefix from icloca where isnull(iscancel,0)<=0 and locacode=" & Val(tolocacode.Text) & "")
+        tolocaprefix.Text = mLocaPrefix
     End Sub
     '
     Private Sub cmdPrnt_Click(sender As Object, e As EventArgs)
         Call RefrPrnt(2)
     End Sub
-    Private Function ConvertToHtmlFile() As String
+    Private Function ConvertToHtml() As String
         Dim i As Integer
         Dim sHTMLContent As String = ""
         Dim strBuilder As New StringBuilder

@@ -151,7 +151,7 @@ Partial Public Class ICUpdtINT
         End If
 
 
-        Dim retval As String = ""
+        Dim mInsertSql As String = ""
         If Len(Trim(mErrMessage)) = 0 Then
             mtranno = 0
             Dim j As Int32
@@ -208,77 +208,77 @@ Partial Public Class ICUpdtINT
                     ' This is the outgoing line at the source location: drcrtype 'C', sign -1,
                     ' with quantity and amount in the credit columns and zero debit. The values
                     ' must stay in the same order as the column list.
-                    retval = retval & "Insert Into ictran" & sYearTag & "(brancode,vochtype,vochno,tranno,"
-                    retval = retval & "vochdate,locacode,itemcode,itemdesc,"
-                    retval = retval & "porqty,qty,qtyc,qtyp,rate,amount,"
-                    retval = retval & "discpct,discamnt,staxpct,staxamnt,netamnt,"
-                    retval = retval & "calccost,costqty,costrate,costamnt,"
-                    retval = retval & "stcktran,drcrtype,drcrsign,"
-                    retval = retval & "drqty,dramount,crqty,cramount,"
-                    retval = retval & "porno,itemremarks,batchid,"
-                    retval = retval & "iscancel) "
-                    retval = retval & "Values(" & Val(brancode.Text) & ",'" & SqlLiteral(vochtype.Text) & "','" & SqlLiteral(vochno.Text) & "',"
-                    retval = retval & mtranno & ","
-                    retval = retval & "'" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
-                    retval = retval & Val(fromlocacode.Text) & ","
+                    mInsertSql = mInsertSql & "Insert Into ictran" & sYearTag & "(brancode,vochtype,vochno,tranno,"
+                    mInsertSql = mInsertSql & "vochdate,locacode,itemcode,itemdesc,"
+                    mInsertSql = mInsertSql & "porqty,qty,qtyc,qtyp,rate,amount,"
+                    mInsertSql = mInsertSql & "discpct,discamnt,staxpct,staxamnt,netamnt,"
+                    mInsertSql = mInsertSql & "calccost,costqty,costrate,costamnt,"
+                    mInsertSql = mInsertSql & "stcktran,drcrtype,drcrsign,"
+                    mInsertSql = mInsertSql & "drqty,dramount,crqty,cramount,"
+                    mInsertSql = mInsertSql & "porno,itemremarks,batchid,"
+                    mInsertSql = mInsertSql & "iscancel) "
+                    mInsertSql = mInsertSql & "Values(" & Val(brancode.Text) & ",'" & SqlLiteral(vochtype.Text) & "','" & SqlLiteral(vochno.Text) & "',"
+                    mInsertSql = mInsertSql & mtranno & ","
+                    mInsertSql = mInsertSql & "'" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+                    mInsertSql = mInsertSql & Val(fromlocacode.Text) & ","
 
                     If IsDBNull(DataGridView1.Rows(j).Cells("itemcode").Value) = True Then
-                        retval = retval & "0,"
+                        mInsertSql = mInsertSql & "0,"
                     Else
-                        retval = retval & Val(DataGridView1.Rows(j).Cells("itemcode").Value) & ","
+                        mInsertSql = mInsertSql & Val(DataGridView1.Rows(j).Cells("itemcode").Value) & ","
                     End If
 
                     If IsDBNull(DataGridView1.Rows(j).Cells("itemdesc").Value) = True Then
-                        retval = retval & "'',"
+                        mInsertSql = mInsertSql & "'',"
                     Else
-                        retval = retval & "'" & Replace(Trim(DataGridView1.Rows(j).Cells("itemdesc").Value), "'", "''") & "',"
+                        mInsertSql = mInsertSql & "'" & Replace(Trim(DataGridView1.Rows(j).Cells("itemdesc").Value), "'", "''") & "',"
                     End If
-                    retval = retval & "0,"
+                    mInsertSql = mInsertSql & "0,"
 
                     If IsDBNull(DataGridView1.Rows(j).Cells("qty").Value) = True Then
-                        retval = retval & "0,"
+                        mInsertSql = mInsertSql & "0,"
                     Else
-                        retval = retval & Val(DataGridView1.Rows(j).Cells("qty").Value) & ","
+                        mInsertSql = mInsertSql & Val(DataGridView1.Rows(j).Cells("qty").Value) & ","
                     End If
 
                     If IsDBNull(DataGridView1.Rows(j).Cells("qtyc").Value) = True Then
-                        retval = retval & "0,"
+                        mInsertSql = mInsertSql & "0,"
                     Else
-                        retval = retval & Val(DataGridView1.Rows(j).Cells("qtyc").Value) & ","
+                        mInsertSql = mInsertSql & Val(DataGridView1.Rows(j).Cells("qtyc").Value) & ","
                     End If
                     If IsDBNull(DataGridView1.Rows(j).Cells("qtyp").Value) = True Then
-                        retval = retval & "0,"
+                        mInsertSql = mInsertSql & "0,"
                     Else
-                        retval = retval & Val(DataGridView1.Rows(j).Cells("qtyp").Value) & ","
+                        mInsertSql = mInsertSql & Val(DataGridView1.Rows(j).Cells("qtyp").Value) & ","
                     End If
                     ' These seven zeros fill rate, amount, discpct, discamnt, staxpct, staxamnt
                     ' and netamnt.
-                    retval = retval & "0,"
-                    retval = retval & "0,"
-                    retval = retval & "0,"
-                    retval = retval & "0,"
-                    retval = retval & "0,"
-                    retval = retval & "0,"
-                    retval = retval & "0,"
+                    mInsertSql = mInsertSql & "0,"
+                    mInsertSql = mInsertSql & "0,"
+                    mInsertSql = mInsertSql & "0,"
+                    mInsertSql = mInsertSql & "0,"
+                    mInsertSql = mInsertSql & "0,"
+                    mInsertSql = mInsertSql & "0,"
+                    mInsertSql = mInsertSql & "0,"
 
                     ' This value is calccost. The costqty, costrate and costamnt values follow.
-                    retval = retval & "1,"
+                    mInsertSql = mInsertSql & "1,"
 
-                    retval = retval & lqty & ","
-                    retval = retval & lcostrate & ","
-                    retval = retval & lamount & ","
+                    mInsertSql = mInsertSql & lqty & ","
+                    mInsertSql = mInsertSql & lcostrate & ","
+                    mInsertSql = mInsertSql & lamount & ","
                     ' This value is stcktran.
-                    retval = retval & "1,"
-                    retval = retval & "'C',"
-                    retval = retval & "-1,"
-                    retval = retval & "0,0,"
+                    mInsertSql = mInsertSql & "1,"
+                    mInsertSql = mInsertSql & "'C',"
+                    mInsertSql = mInsertSql & "-1,"
+                    mInsertSql = mInsertSql & "0,0,"
 
-                    retval = retval & lqty & ","
-                    retval = retval & lamount & ","
-                    retval = retval & "'',"
-                    retval = retval & "'',"
-                    retval = retval & "'" & SqlLiteral(Trim(batchid1)) & "',"
-                    retval = retval & "0" & ");"
+                    mInsertSql = mInsertSql & lqty & ","
+                    mInsertSql = mInsertSql & lamount & ","
+                    mInsertSql = mInsertSql & "'',"
+                    mInsertSql = mInsertSql & "'',"
+                    mInsertSql = mInsertSql & "'" & SqlLiteral(Trim(batchid1)) & "',"
+                    mInsertSql = mInsertSql & "0" & ");"
 
                     batchid1 = ""
                     ' Now is read again here, so the two batch ids of one row can carry different
@@ -291,74 +291,74 @@ Partial Public Class ICUpdtINT
                     ' This is the incoming line at the destination. It mirrors the outgoing line
                     ' with drcrtype 'D', sign +1 and the debit columns filled. Both lines share
                     ' the same tranno and differ by locacode and drcrtype.
-                    retval = retval & "Insert Into ictran" & sYearTag & "(brancode,vochtype,vochno,tranno,"
-                    retval = retval & "vochdate,locacode,itemcode,itemdesc,"
-                    retval = retval & "porqty,qty,qtyc,qtyp,rate,amount,"
-                    retval = retval & "discpct,discamnt,staxpct,staxamnt,netamnt,"
-                    retval = retval & "calccost,costqty,costrate,costamnt,"
-                    retval = retval & "stcktran,drcrtype,drcrsign,"
-                    retval = retval & "drqty,dramount,crqty,cramount,"
-                    retval = retval & "porno,itemremarks,batchid,"
-                    retval = retval & "iscancel) "
-                    retval = retval & "Values(" & Val(brancode.Text) & ",'" & SqlLiteral(vochtype.Text) & "','" & SqlLiteral(vochno.Text) & "',"
-                    retval = retval & mtranno & ","
-                    retval = retval & "'" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
-                    retval = retval & Val(tolocacode.Text) & ","
+                    mInsertSql = mInsertSql & "Insert Into ictran" & sYearTag & "(brancode,vochtype,vochno,tranno,"
+                    mInsertSql = mInsertSql & "vochdate,locacode,itemcode,itemdesc,"
+                    mInsertSql = mInsertSql & "porqty,qty,qtyc,qtyp,rate,amount,"
+                    mInsertSql = mInsertSql & "discpct,discamnt,staxpct,staxamnt,netamnt,"
+                    mInsertSql = mInsertSql & "calccost,costqty,costrate,costamnt,"
+                    mInsertSql = mInsertSql & "stcktran,drcrtype,drcrsign,"
+                    mInsertSql = mInsertSql & "drqty,dramount,crqty,cramount,"
+                    mInsertSql = mInsertSql & "porno,itemremarks,batchid,"
+                    mInsertSql = mInsertSql & "iscancel) "
+                    mInsertSql = mInsertSql & "Values(" & Val(brancode.Text) & ",'" & SqlLiteral(vochtype.Text) & "','" & SqlLiteral(vochno.Text) & "',"
+                    mInsertSql = mInsertSql & mtranno & ","
+                    mInsertSql = mInsertSql & "'" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+                    mInsertSql = mInsertSql & Val(tolocacode.Text) & ","
 
                     If IsDBNull(DataGridView1.Rows(j).Cells("itemcode").Value) = True Then
-                        retval = retval & "0,"
+                        mInsertSql = mInsertSql & "0,"
                     Else
-                        retval = retval & Val(DataGridView1.Rows(j).Cells("itemcode").Value) & ","
+                        mInsertSql = mInsertSql & Val(DataGridView1.Rows(j).Cells("itemcode").Value) & ","
                     End If
 
                     If IsDBNull(DataGridView1.Rows(j).Cells("itemdesc").Value) = True Then
-                        retval = retval & "'',"
+                        mInsertSql = mInsertSql & "'',"
                     Else
-                        retval = retval & "'" & Replace(Trim(DataGridView1.Rows(j).Cells("itemdesc").Value), "'", "''") & "',"
+                        mInsertSql = mInsertSql & "'" & Replace(Trim(DataGridView1.Rows(j).Cells("itemdesc").Value), "'", "''") & "',"
                     End If
-                    retval = retval & "0,"
+                    mInsertSql = mInsertSql & "0,"
 
                     If IsDBNull(DataGridView1.Rows(j).Cells("qty").Value) = True Then
-                        retval = retval & "0,"
+                        mInsertSql = mInsertSql & "0,"
                     Else
-                        retval = retval & Val(DataGridView1.Rows(j).Cells("qty").Value) & ","
+                        mInsertSql = mInsertSql & Val(DataGridView1.Rows(j).Cells("qty").Value) & ","
                     End If
 
                     If IsDBNull(DataGridView1.Rows(j).Cells("qtyc").Value) = True Then
-                        retval = retval & "0,"
+                        mInsertSql = mInsertSql & "0,"
                     Else
-                        retval = retval & Val(DataGridView1.Rows(j).Cells("qtyc").Value) & ","
+                        mInsertSql = mInsertSql & Val(DataGridView1.Rows(j).Cells("qtyc").Value) & ","
                     End If
                     If IsDBNull(DataGridView1.Rows(j).Cells("qtyp").Value) = True Then
-                        retval = retval & "0,"
+                        mInsertSql = mInsertSql & "0,"
                     Else
-                        retval = retval & Val(DataGridView1.Rows(j).Cells("qtyp").Value) & ","
+                        mInsertSql = mInsertSql & Val(DataGridView1.Rows(j).Cells("qtyp").Value) & ","
                     End If
-                    retval = retval & "0,"
-                    retval = retval & "0,"
-                    retval = retval & "0,"
-                    retval = retval & "0,"
-                    retval = retval & "0,"
-                    retval = retval & "0,"
-                    retval = retval & "0,"
+                    mInsertSql = mInsertSql & "0,"
+                    mInsertSql = mInsertSql & "0,"
+                    mInsertSql = mInsertSql & "0,"
+                    mInsertSql = mInsertSql & "0,"
+                    mInsertSql = mInsertSql & "0,"
+                    mInsertSql = mInsertSql & "0,"
+                    mInsertSql = mInsertSql & "0,"
 
-                    retval = retval & "1,"
+                    mInsertSql = mInsertSql & "1,"
 
-                    retval = retval & lqty & ","
-                    retval = retval & lcostrate & ","
-                    retval = retval & lamount & ","
-                    retval = retval & "1,"
-                    retval = retval & "'D',"
-                    retval = retval & "1,"
-                    retval = retval & lqty & ","
-                    retval = retval & lamount & ","
-                    retval = retval & "0,0,"
+                    mInsertSql = mInsertSql & lqty & ","
+                    mInsertSql = mInsertSql & lcostrate & ","
+                    mInsertSql = mInsertSql & lamount & ","
+                    mInsertSql = mInsertSql & "1,"
+                    mInsertSql = mInsertSql & "'D',"
+                    mInsertSql = mInsertSql & "1,"
+                    mInsertSql = mInsertSql & lqty & ","
+                    mInsertSql = mInsertSql & lamount & ","
+                    mInsertSql = mInsertSql & "0,0,"
 
-                    retval = retval & "'',"
-                    retval = retval & "'',"
-                    retval = retval & "'" & SqlLiteral(Trim(batchid1)) & "',"
+                    mInsertSql = mInsertSql & "'',"
+                    mInsertSql = mInsertSql & "'',"
+                    mInsertSql = mInsertSql & "'" & SqlLiteral(Trim(batchid1)) & "',"
 
-                    retval = retval & "0" & ");"
+                    mInsertSql = mInsertSql & "0" & ");"
                 End If
             Next
         End If
@@ -366,8 +366,8 @@ Partial Public Class ICUpdtINT
         ' All lines go in one exec_sql call as statements joined by ";". When no grid row
         ' qualifies, this is skipped, but the delete below still removes every flagged line, so
         ' the voucher is left with no lines.
-        If Len(Trim(mErrMessage)) <= 0 And Len(Trim(retval)) > 0 Then
-            mErrMessage = exec_sql(dsnCompType, dsnCompStr, retval)
+        If Len(Trim(mErrMessage)) <= 0 And Len(Trim(mInsertSql)) > 0 Then
+            mErrMessage = exec_sql(dsnCompType, dsnCompStr, mInsertSql)
             If Len(Trim(mErrMessage)) > 0 Then
                 MsgBox(mErrMessage)
                 Exit Sub

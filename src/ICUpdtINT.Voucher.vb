@@ -9,14 +9,14 @@ Imports System.IO
 Imports DynamicPDF
 Imports DynamicPDF.HtmlConverter
 Partial Public Class ICUpdtINT
-    Private Sub OEUpdtSLS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim asmFullName As String = ""
+    Private Sub ICUpdtINT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim asmReleaseDate As String = ""
         Dim myAssemblyName As String = Me.GetType.Assembly.GetName.Name
         myAssemblyName &= ".dll"
         If System.IO.File.Exists(DLLModule.sComponentPath & "\" & myAssemblyName) Then
-            asmFullName = System.IO.File.GetLastWriteTime(DLLModule.sComponentPath & "\" & myAssemblyName)
+            asmReleaseDate = System.IO.File.GetLastWriteTime(DLLModule.sComponentPath & "\" & myAssemblyName)
         End If
-        Me.Text = sMenudesc & " @ " & DLLModule.sCompName & " (" & DLLModule.sUserId & ") Rel. " & asmFullName
+        Me.Text = sMenudesc & " @ " & DLLModule.sCompName & " (" & DLLModule.sUserId & ") Rel. " & asmReleaseDate
         AlowAdd = (Mid(DLLModule.sAccess, 1, 1) = "1")
         AlowEdt = (Mid(DLLModule.sAccess, 2, 1) = "1")
         AlowDel = (Mid(DLLModule.sAccess, 3, 1) = "1")
@@ -49,12 +49,12 @@ Partial Public Class ICUpdtINT
         Call InitReco()
     End Sub
     Private Sub BindFromLocation()
-        Dim db As New DataTable
-        db = GetLocations()
+        Dim dtLocations As New DataTable
+        dtLocations = GetLocations()
         fromlocadesc.DisplayMember = "locadesc"
         fromlocadesc.ValueMember = "locacode"
-        fromlocadesc.DataSource = db.DefaultView
-        If db.Rows.Count >= 1 Then
+        fromlocadesc.DataSource = dtLocations.DefaultView
+        If dtLocations.Rows.Count >= 1 Then
             fromlocadesc.SelectedIndex = 0
         End If
         On Error Resume Next
@@ -64,12 +64,12 @@ Partial Public Class ICUpdtINT
 
     End Sub
     Private Sub BindToLocation()
-        Dim db As New DataTable
-        db = GetLocations()
+        Dim dtLocations As New DataTable
+        dtLocations = GetLocations()
         tolocadesc.DisplayMember = "locadesc"
         tolocadesc.ValueMember = "locacode"
-        tolocadesc.DataSource = db.DefaultView
-        If db.Rows.Count >= 1 Then
+        tolocadesc.DataSource = dtLocations.DefaultView
+        If dtLocations.Rows.Count >= 1 Then
             tolocadesc.SelectedIndex = 0
         End If
         On Error Resume Next
@@ -89,10 +89,10 @@ Partial Public Class ICUpdtINT
                 mQuery = "Select vochtype,vochno,vochdate From glmast" & DLLModule.sYearTag & " where brancode=" & Val(brancode.Text) & _
                 " and vochtype=@p0 and vochno=@p1 "
 
-                Dim dbo As DataTable = Nothing
-                dbo = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
+                Dim dtHeader As DataTable = Nothing
+                dtHeader = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
 
-                If dbo.Rows.Count >= 1 Then 'record exist, go to edit
+                If dtHeader.Rows.Count >= 1 Then 'record exist, go to edit
                     CurRec = VariantType.Null
                 End If
             End If
@@ -117,55 +117,55 @@ Partial Public Class ICUpdtINT
                     mQuery = "Select * from glmast" & DLLModule.sYearTag & " where brancode=" & Val(brancode.Text) & " and "
                     mQuery = mQuery & "vochtype=@p0 and vochno=@p1 "
 
-                    Dim dbo As DataTable = Nothing
-                    dbo = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
+                    Dim dtHeader As DataTable = Nothing
+                    dtHeader = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
 
-                    If dbo.Rows.Count > 0 Then
-                        If IsDBNull(dbo.Rows(0)("isCancel")) Then
+                    If dtHeader.Rows.Count > 0 Then
+                        If IsDBNull(dtHeader.Rows(0)("isCancel")) Then
                             isCancel.Visible = False
                         Else
-                            isCancel.Visible = IIf(Val(dbo.Rows(0)("iscancel")) <= 0, False, True)
+                            isCancel.Visible = IIf(Val(dtHeader.Rows(0)("iscancel")) <= 0, False, True)
                         End If
-                        If IsDBNull(dbo.Rows(0)("islocked")) Then
+                        If IsDBNull(dtHeader.Rows(0)("islocked")) Then
                             islocked.Visible = False
                         Else
-                            If dbo.Rows(0)("islocked") <= 0 Then
+                            If dtHeader.Rows(0)("islocked") <= 0 Then
                                 islocked.Visible = False
                             Else
                                 islocked.Visible = True
                             End If
                         End If
-                        If IsDBNull(dbo.Rows(0)("vochdate")) Then
+                        If IsDBNull(dtHeader.Rows(0)("vochdate")) Then
                         Else
-                            vochdate.Value = Format(dbo.Rows(0)("vochdate"), DLLModule.sDTDefaultFMT).ToString
+                            vochdate.Value = Format(dtHeader.Rows(0)("vochdate"), DLLModule.sDTDefaultFMT).ToString
                         End If
-                        If IsDBNull(dbo.Rows(0)("remarks")) Then
+                        If IsDBNull(dtHeader.Rows(0)("remarks")) Then
                             remarks.Text = ""
                         Else
-                            remarks.Text = dbo.Rows(0)("remarks")
+                            remarks.Text = dtHeader.Rows(0)("remarks")
                         End If
-                        If IsDBNull(dbo.Rows(0)("locacode")) Then
+                        If IsDBNull(dtHeader.Rows(0)("locacode")) Then
                             fromlocacode.Text = 0
                         Else
-                            fromlocacode.Text = dbo.Rows(0)("locacode")
+                            fromlocacode.Text = dtHeader.Rows(0)("locacode")
                         End If
-                        If IsDBNull(dbo.Rows(0)("locaprefix")) Then
+                        If IsDBNull(dtHeader.Rows(0)("locaprefix")) Then
                             fromlocaprefix.Text = ""
                         Else
-                            fromlocaprefix.Text = dbo.Rows(0)("locaprefix")
+                            fromlocaprefix.Text = dtHeader.Rows(0)("locaprefix")
                         End If
                         If Val(fromlocacode.Text) > 0 Then
                             fromlocadesc.SelectedValue = Val(fromlocacode.Text)
                         End If
-                        If IsDBNull(dbo.Rows(0)("tolocacode")) Then
+                        If IsDBNull(dtHeader.Rows(0)("tolocacode")) Then
                             tolocacode.Text = 0
                         Else
-                            tolocacode.Text = dbo.Rows(0)("tolocacode")
+                            tolocacode.Text = dtHeader.Rows(0)("tolocacode")
                         End If
-                        If IsDBNull(dbo.Rows(0)("tolocaprefix")) Then
+                        If IsDBNull(dtHeader.Rows(0)("tolocaprefix")) Then
                             tolocaprefix.Text = ""
                         Else
-                            tolocaprefix.Text = dbo.Rows(0)("tolocaprefix")
+                            tolocaprefix.Text = dtHeader.Rows(0)("tolocaprefix")
                         End If
                         If Val(tolocacode.Text) > 0 Then
                             tolocadesc.SelectedValue = Val(tolocacode.Text)
@@ -182,12 +182,12 @@ Partial Public Class ICUpdtINT
         mQuery = mQuery & "and x.vochtype=@p0 and x.vochno=@p1 and x.itemcode=a.itemcode and x.batchid=a.batchid "
         mQuery = mQuery & ") "
 
-        Dim dbo1 As DataTable
-        dbo1 = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, Trim(vochtype.Text), Trim(vochno.Text))
-        If dbo1.Rows.Count >= 1 Then
-            If IsDBNull(dbo1.Rows(0)("cnt")) Then
+        Dim dtConsumed As DataTable
+        dtConsumed = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, Trim(vochtype.Text), Trim(vochno.Text))
+        If dtConsumed.Rows.Count >= 1 Then
+            If IsDBNull(dtConsumed.Rows(0)("cnt")) Then
             Else
-                If Val(dbo1.Rows(0)("cnt")) >= 1 Then
+                If Val(dtConsumed.Rows(0)("cnt")) >= 1 Then
                     isConsumed.Visible = True
                 End If
             End If
@@ -329,8 +329,8 @@ Partial Public Class ICUpdtINT
     Private Sub cmdDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDel.Click
         TabControl1.SelectedTab = TabPage1
         misErrors = 0
-        Dim bret As Boolean = ChckPerd(vochdate.Value)
-        If bret = False Then
+        Dim candelete As Boolean = ChckPerd(vochdate.Value)
+        If candelete = False Then
             Dim mResp As VariantType = MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If

@@ -325,7 +325,7 @@ Public Class TransferFormTests
         Assert.Equal(mVochNo, mDocNo)
         ' Mono's WebBrowser keeps no page without an HTML engine, so the page is read where the
         ' preview builds it.
-        Dim mPage As String = GetType(ICUpdtINT).GetMethod("ConvertToHtmlFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Form, Nothing)
+        Dim mPage As String = GetType(ICUpdtINT).GetMethod("ConvertToHtml", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Form, Nothing)
         For Each mPart As String In {"Sample Traders", "INT - 1-" & mVochNo, "Main Store - 1", "Shop Store - 2", "Cooking Oil 1L", "Total : </td>"}
             Assert.Contains(mPart, mPage)
         Next
