@@ -25,7 +25,7 @@ Public Class FindGL
 
                 ' The exact class name is matched, so subclasses of these controls keep the
                 ' default Enter handling.
-                Select Case Me.ActiveControl?.GetType.Name.Trim.ToString.ToUpper
+                Select Case Me.ActiveControl?.GetType.Name.ToUpper
                     Case "TextBox".ToUpper
                         SendKeys.Send("{tab}")
                         Return True
@@ -125,7 +125,6 @@ Public Class FindGL
         End If
 
 
-        dtFindHelpData = New DataTable("FindHelpData")
         dtFindHelpData = getdata(dsnCompType, dsnCompStr, mFindQuery)
         FindGrid.DataSource = dtFindHelpData.DefaultView
 
@@ -138,7 +137,6 @@ Public Class FindGL
     Private Sub FindGrid_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles FindGrid.CellDoubleClick
         ' A negative RowIndex is a header click and selects nothing.
         If FindGrid.Rows.Count > 0 AndAlso e.RowIndex >= 0 Then
-            Dim mTextHelpSele As String = ""
             With FindGrid
                 sFindVochType = vochtype.Text
                 sFindVochNo = .Rows(e.RowIndex).Cells(0).Value
@@ -153,7 +151,6 @@ Public Class FindGL
     Private Sub FindGrid_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FindGrid.DoubleClick
         If FindGrid.SelectedRows.Count > 0 Then
             If FindGrid.SelectedRows(0).Index <> FindGrid.Rows.Count - 1 Then
-                Dim mTextHelpSele As String = ""
                 With FindGrid
                     sFindVochType = vochtype.Text
                     sFindVochNo = .SelectedRows(0).Cells(0).Value

@@ -28,15 +28,14 @@ Public Class FindVoch
         sHelpQuery = sHelpQuery & "left join glaccts b on b.acctcode=a.acctcode and b.brancode=a.brancode "
         ' Only uncancelled vouchers (iscancel null or not positive) of the caller's voucher type
         ' and the current branch are listed. Both filter boxes add to this.
-        sHelpCond1 = "(a.iscancel is null or a.iscancel<=0) and a.vochtype='" & SqlText(CStr(sHelpCurrValu)) & "' "
-        sHelpCond1 = sHelpCond1 & "and a.brancode='" & SqlText(CStr(sBranCode)) & "' "
+        sHelpCond1 = "(a.iscancel is null or a.iscancel<=0) and a.vochtype='" & SqlText(sHelpCurrValu) & "' "
+        sHelpCond1 = sHelpCond1 & "and a.brancode='" & SqlText(sBranCode) & "' "
 
         sHelpCond2 = ""
         sHelpOrder = "a.vochdate,a.vochno"
         sHelpColName = "a.vochno"
 
         sHelpRSet = sHelpQuery & "where " & sHelpCond1 & " " & sHelpCond2 & " order by " & sHelpOrder
-        dtHelpData = New DataTable("HelpData")
         dtHelpData = getdata(dsnCompType, dsnCompStr, sHelpRSet)
         DataGridView1.DataSource = dtHelpData.DefaultView
         Call SetupGridView()
@@ -178,7 +177,6 @@ Public Class FindVoch
             sHelpCond2 = sHelpCond2 & " and (a.vochno like '%" & SqlText(Trim(TextBox3.Text)) & "%') "
         End If
         sHelpRSet = sHelpQuery & "where " & sHelpCond1 & " " & sHelpCond2 & " " & sHelpQuery2 & " order by " & sHelpOrder
-        dtHelpData = New DataTable("HelpData")
         dtHelpData = getdata(dsnCompType, dsnCompStr, sHelpRSet)
         DataGridView1.DataSource = dtHelpData.DefaultView
         If DataGridView1.Rows.Count = 0 Then TextBox2.Text = ""
@@ -194,7 +192,6 @@ Public Class FindVoch
             sHelpCond2 = sHelpCond2 & " and (a.vochno like '%" & SqlText(Trim(TextBox3.Text)) & "%') "
         End If
         sHelpRSet = sHelpQuery & "where " & sHelpCond1 & " " & sHelpCond2 & " " & sHelpQuery2 & " order by " & sHelpOrder
-        dtHelpData = New DataTable("HelpData")
         dtHelpData = getdata(dsnCompType, dsnCompStr, sHelpRSet)
         DataGridView1.DataSource = dtHelpData.DefaultView
         If DataGridView1.Rows.Count = 0 Then TextBox2.Text = ""

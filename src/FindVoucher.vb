@@ -31,7 +31,6 @@ Public Class FindVoucher
         sHelpColName = "a.vochno"
         sHelpRSet = (sHelpQuery & "where ") + sHelpCond1 & " " & sHelpCond2 & " order by " & sHelpOrder
 
-        dtHelpData = New DataTable("HelpData")
         dtHelpData = getdata(dsnCompType, dsnCompStr, sHelpRSet)
         DataGridView1.DataSource = dtHelpData.DefaultView
         Call SetupGridView()
@@ -178,7 +177,6 @@ Public Class FindVoucher
             sHelpCond2 = " and (b.acctdesc like '%" + SqlLiteralText(Trim(TextBox1.Text)) + "%') "
         End If
         sHelpRSet = (sHelpQuery & "where ") + sHelpCond1 & " " & sHelpCond2 & " " & sHelpQuery2 & " order by " & sHelpOrder
-        dtHelpData = New DataTable("HelpData")
         dtHelpData = getdata(dsnCompType, dsnCompStr, sHelpRSet)
         DataGridView1.DataSource = dtHelpData.DefaultView
         If DataGridView1.Rows.Count = 0 Then TextBox2.Text = ""

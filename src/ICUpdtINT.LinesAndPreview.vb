@@ -225,7 +225,6 @@ Partial Public Class ICUpdtINT
         ' Switching branch is refused while a record is being entered, so unsaved lines are not
         ' lost.
         If AddMode > 0 Then Exit Sub
-        mNewBranCode = ""
         mNewBranCode = HelpModule.HelpShow("brancode", Name, brancode.Text, "brancode", Val(brancode.Text), "")
         ' An empty lookup result leaves the current branch in place.
         If Len(Trim(mNewBranCode)) > 0 Then
@@ -282,8 +281,7 @@ Partial Public Class ICUpdtINT
         cmdstr = cmdstr & "and a.vochtype='" & Replace(vochtype.Text, "'", "''") & "' "
         cmdstr = cmdstr & "and a.vochno='" & Replace(vochno.Text, "'", "''") & "' "
         cmdstr = cmdstr & "order by b.tranno"
-        Dim dtReport As New DataTable("RptTable")
-        dtReport = getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, cmdstr)
+        Dim dtReport As DataTable = getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, cmdstr)
         ' If the stored document has no rows, the preview is not shown; this result set is used
         ' only as that check.
         If dtReport.Rows.Count <= 0 Then
@@ -292,7 +290,6 @@ Partial Public Class ICUpdtINT
             Exit Sub
         End If
         Me.Cursor = Cursors.Default
-        htmlContent = ""
         ' The preview is built from the current grid and form fields, not from the rows fetched
         ' above. The returned string is the HTML markup itself.
         htmlContent = ConvertToHtml()
@@ -315,21 +312,17 @@ Partial Public Class ICUpdtINT
 
     Private Sub fromlocadesc_SelectedIndexChanged(sender As Object, e As EventArgs) Handles fromlocadesc.SelectedIndexChanged
         If AddMode < 1 Then Exit Sub
-        Dim mLocaPrefix As String
         ' The location code is taken from the combo's bound value; the prefix then comes from
         ' icloca, with '' when no prefix is set.
         fromlocacode.Text = Me.fromlocadesc.SelectedValue
-        mLocaPrefix = getitem(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, "select top 1 isnull(locaprefix,'') as locaprefix from icloca where isnull(iscancel,0)<=0 and locacode=" & Val(fromlocacode.Text) & "")
-        fromlocaprefix.Text = mLocaPrefix
+        fromlocaprefix.Text = getitem(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, "select top 1 isnull(locaprefix,'') as locaprefix from icloca where isnull(iscancel,0)<=0 and locacode=" & Val(fromlocacode.Text) & "")
     End Sub
     '
     Private Sub tolocadesc_SelectedIndexChanged(sender As Object, e As EventArgs) Handles tolocadesc.SelectedIndexChanged
         If AddMode < 1 Then Exit Sub
-        Dim mLocaPrefix As String
         ' Same lookup as for the source location, applied to the destination.
         tolocacode.Text = Me.tolocadesc.SelectedValue
-        mLocaPrefix = getitem(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, "select top 1 isnull(locaprefix,'') as locaprefix from icloca where isnull(iscancel,0)<=0 and locacode=" & Val(tolocacode.Text) & "")
-        tolocaprefix.Text = mLocaPrefix
+        tolocaprefix.Text = getitem(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, "select top 1 isnull(locaprefix,'') as locaprefix from icloca where isnull(iscancel,0)<=0 and locacode=" & Val(tolocacode.Text) & "")
     End Sub
     '
     Private Sub cmdPrnt_Click(sender As Object, e As EventArgs)
@@ -337,7 +330,6 @@ Partial Public Class ICUpdtINT
     End Sub
     Private Function ConvertToHtml() As String
         Dim i As Integer
-        Dim sHTMLContent As String = ""
         Dim strBuilder As New StringBuilder
         '
         strBuilder.Append("<html xmlns='http://www.w3.org/1999/xhtml'>")
@@ -409,9 +401,9 @@ Partial Public Class ICUpdtINT
         ' The body loop must use the same filter, or the cells shift under the wrong headers.
         For i = 0 To DataGridView1.Columns.Count - 1
             If DataGridView1.Columns(i).Visible = True Then
-                If Len(Trim(DataGridView1.Columns(i).HeaderText.ToString)) > 0 And Trim(DataGridView1.Columns(i).HeaderText.ToString) <> ">" Then
+                If Len(Trim(DataGridView1.Columns(i).HeaderText)) > 0 And Trim(DataGridView1.Columns(i).HeaderText) <> ">" Then
                     strBuilder.Append("<td align='center' valign='top' style='border: solid 1px blue;'>")
-                    strBuilder.Append(DataGridView1.Columns(i).HeaderText.ToString)
+                    strBuilder.Append(DataGridView1.Columns(i).HeaderText)
                     strBuilder.Append("</td>")
                 End If
             End If
@@ -423,7 +415,7 @@ Partial Public Class ICUpdtINT
             '
             For k As Integer = 0 To DataGridView1.Columns.Count - 1
                 If DataGridView1.Columns(k).Visible = True Then
-                    If Len(Trim(DataGridView1.Columns(k).HeaderText.ToString)) > 0 And Trim(DataGridView1.Columns(k).HeaderText.ToString) <> ">" Then
+                    If Len(Trim(DataGridView1.Columns(k).HeaderText)) > 0 And Trim(DataGridView1.Columns(k).HeaderText) <> ">" Then
                         strBuilder.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
                         ' NULL cells get a non-breaking space so the cell still draws its border.
                         If IsDBNull(DataGridView1.Rows(j).Cells(k).Value) Then
@@ -465,9 +457,7 @@ Partial Public Class ICUpdtINT
         strBuilder.Append("</html>")
 
 
-        sHTMLContent = strBuilder.ToString()
-
-        Return sHTMLContent
+        Return strBuilder.ToString()
     End Function
 
 End Class

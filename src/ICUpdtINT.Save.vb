@@ -18,23 +18,18 @@ Partial Public Class ICUpdtINT
 
         RefrTotal()
 
-        Dim mbResult As VariantType
         Dim cansave As Boolean
         ' A count left by an earlier refused save or delete must not stop this one.
         misErrors = 0
-        cansave = ChckPerd((vochdate.Value))
+        cansave = ChckPerd(vochdate.Value)
         If cansave = False Then
-            mbResult = MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
         If misErrors > 0 Then Exit Sub
 
-        Dim curdt As String
-
-        curdt = Format(vochdate.Value, "yyyyMMdd")
-        Dim PostDate As String = ""
-
-        PostDate = getitem(dsnCompType, dsnCompStr, "select max(postdate) as postdate from adposting ")
+        Dim curdt As String = Format(vochdate.Value, "yyyyMMdd")
+        Dim PostDate As String = getitem(dsnCompType, dsnCompStr, "select max(postdate) as postdate from adposting ")
         If IsDBNull(PostDate) = True Then
         Else
             If Len(Trim(PostDate)) > 0 Then
@@ -43,7 +38,7 @@ Partial Public Class ICUpdtINT
                 ' stored in the same yyyyMMdd form. A voucher dated on or before the last posted
                 ' day is rejected.
                 If curdt <= Trim(PostDate) Then
-                    mbResult = MsgBox("Cannot delete transactions in Posted Period", MsgBoxStyle.OkOnly, "WARNING")
+                    MsgBox("Cannot delete transactions in Posted Period", MsgBoxStyle.OkOnly, "WARNING")
                     misErrors = misErrors + 1
                 End If
             End If
@@ -53,31 +48,27 @@ Partial Public Class ICUpdtINT
         misErrors = 0
 
         If misErrors <= 0 And IsDBNull(vochdate.Value) = True Then
-            mbResult = MsgBox("Date not properly entered!", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Date not properly entered!", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
 
         If misErrors <= 0 And DataGridView1.Rows.Count <= 0 Then
-            mbResult = MsgBox("No Child Transactions exist, save will not process further", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("No Child Transactions exist, save will not process further", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
         If misErrors <= 0 And Val(fromlocacode.Text) <= 0 Then
-            mbResult = MsgBox("Invalid Location / Store Selected, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Invalid Location / Store Selected, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
 
         If misErrors <= 0 And Len(Trim(fromlocaprefix.Text)) <= 0 Then
-            mbResult = MsgBox("Invalid Location Prefix Selected, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Invalid Location Prefix Selected, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
         If misErrors > 0 Then
             vochdate.Focus()
             Exit Sub
         End If
-        txtMessage.Text = ""
-        misErrors = 0
-        mErrMessage = ""
-
         txtMessage.Text = ""
         misErrors = 0
         mErrMessage = ""
@@ -115,7 +106,7 @@ Partial Public Class ICUpdtINT
         If Len(Trim(mErrMessage)) = 0 Then
 
             mQuery = "Update glmast" & sYearTag & " Set "
-            mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+            mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
             mQuery = mQuery & "locacode=" & Val(fromlocacode.Text) & ","
             mQuery = mQuery & "locadesc='" & Replace(Trim(fromlocadesc.Text), "'", "''") & "',"
             mQuery = mQuery & "locaprefix='" & SqlLiteral(fromlocaprefix.Text) & "',"
@@ -199,8 +190,7 @@ Partial Public Class ICUpdtINT
                     ' example, item 101, branch 1, location 5, type IT, number 12 and tranno 3
                     ' give 101_1_5_<yyyyMMddhhmmss>_IT12_3. Str puts a leading space on positive
                     ' numbers, which Trim removes. The hh format is the 12-hour clock.
-                    Dim batchid1 As String = ""
-                    batchid1 = (Trim(Str(litemcode))) & "_" & Trim(brancode.Text) & "_" & Trim(fromlocacode.Text) & "_"
+                    Dim batchid1 As String = Trim(Str(litemcode)) & "_" & Trim(brancode.Text) & "_" & Trim(fromlocacode.Text) & "_"
                     batchid1 = batchid1 & Format(Now, "yyyyMMddhhmmss") & "_"
                     batchid1 = batchid1 & Trim(vochtype.Text) & Trim(vochno.Text) & "_"
                     batchid1 = batchid1 & Trim(Str(mtranno))
@@ -219,7 +209,7 @@ Partial Public Class ICUpdtINT
                     mInsertSql = mInsertSql & "iscancel) "
                     mInsertSql = mInsertSql & "Values(" & Val(brancode.Text) & ",'" & SqlLiteral(vochtype.Text) & "','" & SqlLiteral(vochno.Text) & "',"
                     mInsertSql = mInsertSql & mtranno & ","
-                    mInsertSql = mInsertSql & "'" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+                    mInsertSql = mInsertSql & "'" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
                     mInsertSql = mInsertSql & Val(fromlocacode.Text) & ","
 
                     If IsDBNull(DataGridView1.Rows(j).Cells("itemcode").Value) = True Then
@@ -280,10 +270,9 @@ Partial Public Class ICUpdtINT
                     mInsertSql = mInsertSql & "'" & SqlLiteral(Trim(batchid1)) & "',"
                     mInsertSql = mInsertSql & "0" & ");"
 
-                    batchid1 = ""
                     ' Now is read again here, so the two batch ids of one row can carry different
                     ' timestamps if a second passes between them.
-                    batchid1 = (Trim(Str(litemcode))) & "_" & Trim(brancode.Text) & "_" & Trim(tolocacode.Text) & "_"
+                    batchid1 = Trim(Str(litemcode)) & "_" & Trim(brancode.Text) & "_" & Trim(tolocacode.Text) & "_"
                     batchid1 = batchid1 & Format(Now, "yyyyMMddhhmmss") & "_"
                     batchid1 = batchid1 & Trim(vochtype.Text) & Trim(vochno.Text) & "_"
                     batchid1 = batchid1 & Trim(Str(mtranno))
@@ -302,7 +291,7 @@ Partial Public Class ICUpdtINT
                     mInsertSql = mInsertSql & "iscancel) "
                     mInsertSql = mInsertSql & "Values(" & Val(brancode.Text) & ",'" & SqlLiteral(vochtype.Text) & "','" & SqlLiteral(vochno.Text) & "',"
                     mInsertSql = mInsertSql & mtranno & ","
-                    mInsertSql = mInsertSql & "'" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+                    mInsertSql = mInsertSql & "'" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
                     mInsertSql = mInsertSql & Val(tolocacode.Text) & ","
 
                     If IsDBNull(DataGridView1.Rows(j).Cells("itemcode").Value) = True Then
@@ -458,7 +447,7 @@ Partial Public Class ICUpdtINT
         Else
             ' The voucher date is kept for the next entry, and the form goes back to view mode.
             mCurrDate = vochdate.Value
-            AddMode = 0
+            AddMode = VariantType.Empty
             CurRec = vbNull
             RefrForm()
             ActiForm()

@@ -25,7 +25,7 @@ Partial Public Class ICUpdtINT
         CurRec = VariantType.Empty
         AddMode = VariantType.Empty
         vochtype.Text = DLLModule.sFormpara
-        mCurrDate = Format(Date.Now, DLLModule.sDTDefaultFMT).ToString
+        mCurrDate = Format(Date.Now, DLLModule.sDTDefaultFMT)
         KeyPreview = True
         cmdSwBranch.Visible = True
         brancode.Text = DLLModule.sBranCode
@@ -49,8 +49,7 @@ Partial Public Class ICUpdtINT
         Call InitReco()
     End Sub
     Private Sub BindFromLocation()
-        Dim dtLocations As New DataTable
-        dtLocations = GetLocations()
+        Dim dtLocations As DataTable = GetLocations()
         fromlocadesc.DisplayMember = "locadesc"
         fromlocadesc.ValueMember = "locacode"
         fromlocadesc.DataSource = dtLocations.DefaultView
@@ -64,8 +63,7 @@ Partial Public Class ICUpdtINT
 
     End Sub
     Private Sub BindToLocation()
-        Dim dtLocations As New DataTable
-        dtLocations = GetLocations()
+        Dim dtLocations As DataTable = GetLocations()
         tolocadesc.DisplayMember = "locadesc"
         tolocadesc.ValueMember = "locacode"
         tolocadesc.DataSource = dtLocations.DefaultView
@@ -89,8 +87,7 @@ Partial Public Class ICUpdtINT
                 mQuery = "Select vochtype,vochno,vochdate From glmast" & DLLModule.sYearTag & " where brancode=" & Val(brancode.Text) & _
                 " and vochtype=@p0 and vochno=@p1 "
 
-                Dim dtHeader As DataTable = Nothing
-                dtHeader = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
+                Dim dtHeader As DataTable = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
 
                 If dtHeader.Rows.Count >= 1 Then 'record exist, go to edit
                     CurRec = VariantType.Null
@@ -109,7 +106,7 @@ Partial Public Class ICUpdtINT
             If CurRec <= 0 Then
                 If AddMode = VariantType.Null Then
                     vochno.Text = "**NEW**"
-                    vochdate.Value = Format(mCurrDate, DLLModule.sDTDefaultFMT).ToString
+                    vochdate.Value = Format(mCurrDate, DLLModule.sDTDefaultFMT)
                 End If
             Else
                 If Len(Trim(vochno.Text)) > 0 Then
@@ -117,8 +114,7 @@ Partial Public Class ICUpdtINT
                     mQuery = "Select * from glmast" & DLLModule.sYearTag & " where brancode=" & Val(brancode.Text) & " and "
                     mQuery = mQuery & "vochtype=@p0 and vochno=@p1 "
 
-                    Dim dtHeader As DataTable = Nothing
-                    dtHeader = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
+                    Dim dtHeader As DataTable = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, vochtype.Text, vochno.Text)
 
                     If dtHeader.Rows.Count > 0 Then
                         If IsDBNull(dtHeader.Rows(0)("isCancel")) Then
@@ -137,7 +133,7 @@ Partial Public Class ICUpdtINT
                         End If
                         If IsDBNull(dtHeader.Rows(0)("vochdate")) Then
                         Else
-                            vochdate.Value = Format(dtHeader.Rows(0)("vochdate"), DLLModule.sDTDefaultFMT).ToString
+                            vochdate.Value = Format(dtHeader.Rows(0)("vochdate"), DLLModule.sDTDefaultFMT)
                         End If
                         If IsDBNull(dtHeader.Rows(0)("remarks")) Then
                             remarks.Text = ""
@@ -182,8 +178,7 @@ Partial Public Class ICUpdtINT
         mQuery = mQuery & "and x.vochtype=@p0 and x.vochno=@p1 and x.itemcode=a.itemcode and x.batchid=a.batchid "
         mQuery = mQuery & ") "
 
-        Dim dtConsumed As DataTable
-        dtConsumed = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, Trim(vochtype.Text), Trim(vochno.Text))
+        Dim dtConsumed As DataTable = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, Trim(vochtype.Text), Trim(vochno.Text))
         If dtConsumed.Rows.Count >= 1 Then
             If IsDBNull(dtConsumed.Rows(0)("cnt")) Then
             Else
@@ -331,7 +326,7 @@ Partial Public Class ICUpdtINT
         misErrors = 0
         Dim candelete As Boolean = ChckPerd(vochdate.Value)
         If candelete = False Then
-            Dim mResp As VariantType = MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
         If misErrors > 0 Then
@@ -341,15 +336,14 @@ Partial Public Class ICUpdtINT
         If AddMode = VariantType.Empty Then
             Dim mAnswer As Object
             Dim mFindPost As String = Format(vochdate.Value, "yyyyMMdd")
-            Dim mPostdate As String = ""
-            mPostdate = DBFunctions.getitem(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, "select max(postdate) as postdate from adposting ")
+            Dim mPostdate As String = DBFunctions.getitem(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, "select max(postdate) as postdate from adposting ")
             If IsDBNull(mPostdate) Then
             Else
                 If Len(Trim(mPostdate)) <= 0 Then
                 Else
                     If mFindPost > Trim(mPostdate) Then
                     Else
-                        mAnswer = MsgBox("Cannot delete transactions in Posted Period", MsgBoxStyle.OkOnly, "WARNING")
+                        MsgBox("Cannot delete transactions in Posted Period", MsgBoxStyle.OkOnly, "WARNING")
                         misErrors = misErrors + 1
                     End If
                 End If
