@@ -215,16 +215,7 @@ Partial Public Class ICUpdtINT
         pkngunit.Visible = AddMode >= 1
         packsize.Visible = AddMode >= 1
         measunit.Visible = AddMode >= 1
-        txtpacksize.Visible = AddMode >= 1
-        txtwtpunit.Visible = AddMode >= 1
-        txtpkngunit.Visible = AddMode >= 1
-        packsize.Visible = AddMode >= 1
-        measunit.Visible = AddMode >= 1
-        pkngunit.Visible = AddMode >= 1
         fromlocacode.Visible = AddMode >= 1
-        itemdesc.Visible = AddMode >= 1
-        itemcode.Visible = AddMode >= 1
-        GridStock.Visible = AddMode >= 1
 
         If AddMode >= 1 And CurRec <= 0 Then
             fromlocadesc.Enabled = True
